@@ -1103,7 +1103,7 @@ Partial Public Class Form1
         On Error Resume Next
 
         If _picSample_0.InvokeRequired Then
-            Dim d As New SendMessageCallback1(AddressOf SendMessage0)
+            Dim d As New SendMessageCallback0(AddressOf SendMessage0)
             Invoke(d, New Object() {action0, payload0})
         Else
             Select Case action0
