@@ -9,6 +9,7 @@ using DPUruNet;
 using FPIdentify.My;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
+using Constants = DPUruNet.Constants;
 
 // DPFJ_PROBABILITY_ONE is the largest false accept probability value for a one-to-many comparison.
 
@@ -115,7 +116,7 @@ namespace FPIdentify
             List<string> records = new List<string>();
 
             // Falls back to c:\fpdata when the registry value is absent.
-            string DBLocation = Conversions.ToString(MyProject.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\\software\\j2\\fp", "dbloc", "c:\\fpdata"));
+            string DBLocation = Conversions.ToString(MyProject.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\\software\\norvora\\fp", "dbloc", "c:\\fpdata"));
 
             // Mid with position Length returns the last character. This guarantees a trailing
             // backslash before the file name is appended.
