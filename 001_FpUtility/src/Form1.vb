@@ -896,6 +896,7 @@ Partial Public Class Form1
         Dim DialogResult As System.Windows.Forms.DialogResult = FolderBrowserDialog1.ShowDialog()
         If DialogResult = System.Windows.Forms.DialogResult.OK Then
             DBLocation.Text = FolderBrowserDialog1.SelectedPath
+            GetUsers()
         End If
 
     End Sub
@@ -1472,8 +1473,8 @@ Partial Public Class Form1
                     x = sr.ReadLine
                     If x.StartsWith("simple:") Then
                         ' In a simple record the line after the data is the blob, so this read
-                        ' moves the reader on to the next user id.
-                        linex = sr.ReadLine
+                        ' moves the reader on to the next user id and keeps linex for the warning.
+                        sr.ReadLine()
                         ' Same colon offset as in GetUserData: for "simple:1234", IndexOf gives 6
                         ' and Mid(x, 8) is "1234".
                         If Mid(x, x.IndexOf(":") + 2) = SimpleData.Text Then

@@ -385,6 +385,19 @@ jump:
                     Exit Sub
                 End If
                 Exit Sub
+
+            Case 54
+                ControlButtonFlag = False
+                AltButtonFlag = False
+                If FKeyButtonFlag = False Then
+                    ' FormFkey must run before DrawFkey, which reads ControlString. The F-key
+                    ' layout stays until a shift press clears the flags and redraws.
+                    FormFkey()
+                    DrawFkey()
+                Else
+                    Exit Sub
+                End If
+                Exit Sub
         End Select
 
         'NOTE: DONT COMMENT OUT BELOW
@@ -477,6 +490,8 @@ jump:
 
                 Case 53
                     s = "Alt"
+                Case 54
+                    s = "F-Key"
                 Case Else
                     s = Mid(tempstring, index + 1, 1)
             End Select
