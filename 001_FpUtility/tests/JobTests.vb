@@ -14,7 +14,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub U2_EnrolsASimpleUserWithFourScans()
+    Public Sub U2_EnrolsSimpleUsersWithFourScansEach()
         Dim form = Start()
         form.RadioButton1.Checked = True
         form.btnUserId.PerformClick()
@@ -29,7 +29,16 @@ Public Class JobTests
         Next
         Scan(1)
         WaitFor(Function() form.ListBox1.Items.Contains("ALICE"))
-        Assert.Equal(SimpleRecord("ALICE", "1234", 1), File.ReadAllLines(DbFile()))
+        form.btnUserId.PerformClick()
+        TypeAndDone("BOB")
+        form.btnSimple.PerformClick()
+        TypeAndDone("5678")
+        form.btnSaveUser.PerformClick()
+        For i = 1 To 4
+            Scan(2)
+        Next
+        WaitFor(Function() form.ListBox1.Items.Contains("BOB"))
+        Assert.Equal(SimpleRecord("ALICE", "1234", 1).Concat(SimpleRecord("BOB", "5678", 2)), File.ReadAllLines(DbFile()))
     End Sub
 
     <Fact>

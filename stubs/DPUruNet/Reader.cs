@@ -38,6 +38,7 @@ namespace DPUruNet
 
         private readonly string folder;
         private volatile bool capturing;
+        private Thread thread;
 
         internal Reader(string folder)
         {
@@ -49,12 +50,15 @@ namespace DPUruNet
             return Directory.Exists(folder) ? Constants.ResultCode.DP_SUCCESS : Constants.ResultCode.DP_DEVICE_FAILURE;
         }
 
+        // One capture thread serves the reader for its lifetime, as a device's own thread does, so
+        // controls that a handler made on it stay reachable in later captures.
         public Constants.ResultCode CaptureAsync()
         {
-            if (!capturing)
+            capturing = true;
+            if (thread == null)
             {
-                capturing = true;
-                new Thread(Capture) { IsBackground = true }.Start();
+                thread = new Thread(Capture) { IsBackground = true };
+                thread.Start();
             }
             return Constants.ResultCode.DP_SUCCESS;
         }
@@ -72,10 +76,10 @@ namespace DPUruNet
 
         private void Capture()
         {
-            while (capturing)
+            while (true)
             {
                 // A file younger than 0.2 s may still be being written.
-                FileInfo file = new DirectoryInfo(folder).GetFiles()
+                FileInfo file = !capturing ? null : new DirectoryInfo(folder).GetFiles()
                     .Where(f => DateTime.UtcNow - f.LastWriteTimeUtc > TimeSpan.FromMilliseconds(200))
                     .OrderBy(f => f.LastWriteTimeUtc).ThenBy(f => f.Name).FirstOrDefault();
                 if (file == null)
