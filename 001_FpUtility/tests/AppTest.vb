@@ -32,11 +32,11 @@ Public MustInherit Class AppTest
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        CloseForms()
         Registry.LocalMachine.DeleteSubKeyTree("software\norvora\fp", False)
         For Each pair In saved
             Registry.SetValue(Key, pair.Key, pair.Value)
         Next
+        CloseForms()
         Directory.Delete(Db, True)
         Directory.Delete(ReaderDir, True)
     End Sub
