@@ -46,6 +46,8 @@ namespace FPIdentify.Tests
         {
             foreach (Process p in started.Where(p => !p.HasExited))
                 p.Kill();
+            // Until they are gone (AutoIt's stand-in runs under FPIdentify's name too), a next start would count them.
+            WaitFor(() => Process.GetProcessesByName("FPIdentify").Length + Process.GetProcessesByName("FpUtility").Length == 0);
             Registry.LocalMachine.DeleteSubKeyTree(@"software\norvora\fp", false);
             using (RegistryKey k = Registry.LocalMachine.CreateSubKey(@"software\norvora\fp"))
             {
