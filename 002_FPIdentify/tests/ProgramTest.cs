@@ -71,11 +71,15 @@ namespace FPIdentify.Tests
             string runtime = Path.Combine(Bin, name);
             if (!File.Exists(runtime))
                 File.Copy(Run("sh", "-c \"readlink -f $(command -v mono)\"").Trim(), runtime);
-            ProcessStartInfo info = new ProcessStartInfo(runtime, name + ".exe") { UseShellExecute = false, WorkingDirectory = Bin };
+            ProcessStartInfo info = new ProcessStartInfo(runtime, name + ".exe") { UseShellExecute = false, WorkingDirectory = Bin, RedirectStandardOutput = true, RedirectStandardError = true };
             info.EnvironmentVariables["MONO_IOMAP"] = "all";
             info.EnvironmentVariables["FP_READER_DIR"] = readerDir ?? ReaderDir;
             info.EnvironmentVariables["AUTOIT3_LOG"] = Log;
             Process p = Process.Start(info);
+            p.OutputDataReceived += (sender, e) => { };
+            p.ErrorDataReceived += (sender, e) => { };
+            p.BeginOutputReadLine();
+            p.BeginErrorReadLine();
             started.Add(p);
             return p;
         }
