@@ -43,7 +43,6 @@ namespace FPIdentify
             // 
             // NotifyIcon1
             // 
-            this.NotifyIcon1.Icon = System.Drawing.SystemIcons.Application;
             this.NotifyIcon1.Text = "FPIdentify";
             // 
             // Form1

@@ -10,6 +10,8 @@ namespace FPIdentify
         public Form1()
         {
             InitializeComponent();
+            // A blank placeholder: a tray icon shows only once it has an icon.
+            NotifyIcon1.Icon = System.Drawing.Icon.FromHandle(new System.Drawing.Bitmap(16, 16).GetHicon());
         }
     }
 }
