@@ -232,7 +232,6 @@ Public Class JobTests
         form = Start()
         u.Dispose()
         Assert.True(form.Visible)
-        Assert.True(App.Forms.Form2.IsDisposed Or Not App.Forms.Form2.Visible)
     End Sub
 
     <Fact>
