@@ -90,6 +90,11 @@ Partial Public Class Form1
         SimpleData.Enabled = False
         Module1.ClearMsrData()
         grpauto.Visible = True
+        ' A capture under way stops, and its scans are dropped, so the next enrolment starts anew.
+        If Form_Main.CurrentReader IsNot Nothing Then Form_Main.CancelCaptureAndCloseReader(AddressOf OnCaptured)
+        preenrollmentFmds.Clear()
+        count = 0
+        count1 = 0
     End Sub
 
     ''' <summary>
@@ -228,7 +233,7 @@ Partial Public Class Form1
         End If
 
         ' Set the current reader.
-        Form_Main.CurrentReader = readers(0)
+        If readers.Count > 0 Then Form_Main.CurrentReader = readers(0)
 
         Dim x As String
 
@@ -240,8 +245,8 @@ Partial Public Class Form1
 
         TextBox1.Text = x
 
-        ' The override phrase comes from the registry only when one is stored; otherwise the
-        ' designer text stays.
+        ' The override phrase, as stored (see StoredPhrase), comes from the registry only when one
+        ' is stored; otherwise the designer text stays.
         If My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "MgrOverride", Nothing) <> Nothing Then Override.Text = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "MgrOverride", Nothing)
 
         ' Only the exact value "yes" turns manager-only access on. A missing value or "no" leaves
@@ -342,7 +347,7 @@ Partial Public Class Form1
         cmdSave(blob)
         If MgrCheck.Checked = True Then
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "MgrOnly", "yes")
-            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "MgrOverride", Override.Text)
+            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "MgrOverride", StoredPhrase(Override.Text))
         Else
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "MgrOnly", "no")
         End If
@@ -392,6 +397,7 @@ Partial Public Class Form1
                 Loop
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                If fs IsNot Nothing Then fs.Close()
             End Try
         End If
     End Sub
@@ -541,6 +547,9 @@ Partial Public Class Form1
 
         Catch ex As Exception
             MsgBox(ex.ToString)
+            sr.Close()
+            sw.Close()
+            Exit Sub
         End Try
 
 
@@ -628,6 +637,15 @@ Partial Public Class Form1
 
                             x = sr.ReadLine()
                             length = x.IndexOf(":") + 2
+                            ' The data type is set before the fields are filled, since its change
+                            ' handler writes defaults into them. A record whose preamble starts
+                            ' with "^Q" is shown under RadioButton3; any other track record is
+                            ' shown under RadioButton2.
+                            If Mid(x, length).StartsWith("^Q") Then
+                                RadioButton3.Checked = True
+                            Else
+                                RadioButton2.Checked = True
+                            End If
                             MsrAdvance.MsrDataPreamble.Text = Mid(x, length)
 
                             x = sr.ReadLine()
@@ -667,20 +685,13 @@ Partial Public Class Form1
                             length = x.IndexOf(":") + 2
                             MsrAdvance.EndofDataTerminator.Text = Mid(x, length)
 
-                            ' A record whose preamble starts with "^Q" is shown under
-                            ' RadioButton3; any other track record is shown under RadioButton2.
-                            If MsrAdvance.MsrDataPreamble.Text.StartsWith("^Q") Then
-                                RadioButton3.Checked = True
-                            Else
-                                RadioButton2.Checked = True
-                            End If
-
                         End If
                         btnSaveUser.Enabled = True
                     End If
                 Loop
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                If fs IsNot Nothing Then fs.Close()
             End Try
         End If
 
@@ -1053,11 +1064,11 @@ Partial Public Class Form1
 
                     ' Cancel capture (so no events), then close reader.
                     Form_Main.CancelCaptureAndCloseReader(AddressOf OnCaptured)
-                    ' OnCaptured only sets this flag. Timer1 then resets the form and reloads the
-                    ' list on the UI thread.
-                    FPDoneFlag = True
                     preenrollmentFmds.Clear()
                     Done(xblob) ' xblob
+                    ' The flag is set only once the record is saved. Timer1 then resets the form
+                    ' and reloads the list on the UI thread.
+                    FPDoneFlag = True
                 Else
                     SetDot0(True)
                 End If
@@ -1362,25 +1373,20 @@ Partial Public Class Form1
 #End Region
 
     ''' <summary>
-    ''' New Bitmap(image, size) rescales rather than crops. Each step takes the same n off both
-    ''' width and height, so the aspect ratio changes. With the 85x109 boxes, a 300x400 image gives
-    ''' n = 291 and becomes 9x109. If a side is smaller than n, the size is not positive and the
-    ''' Bitmap constructor throws.
+    ''' New Bitmap(image, size) rescales rather than crops. Each step scales width and height by
+    ''' the same factor, so the aspect ratio stays. With the 85x109 boxes, a 357x392 image becomes
+    ''' 99x109 and then 85x93.
     ''' </summary>
     Private Sub ScaleImage(ByVal p As PictureBox, ByRef i As Bitmap)
-        'Cut off top and bottom
+        'Fit the height
         If i.Height > p.Height Then
-            Dim n As Integer
-            n = i.Height - p.Height
-            Dim thumb1 As New Bitmap(i, New Size(i.Width - n, i.Height - n))
+            Dim thumb1 As New Bitmap(i, New Size(i.Width * p.Height \ i.Height, p.Height))
             i = thumb1
         End If
 
-        'Cut off left and right
+        'Fit the width
         If i.Width > p.Width Then
-            Dim n As Integer
-            n = i.Width - p.Width
-            Dim thumb2 As New Bitmap(i, New Size(i.Width - n, i.Height - n))
+            Dim thumb2 As New Bitmap(i, New Size(p.Width, i.Height * p.Width \ i.Width))
             i = thumb2
         End If
 
@@ -1551,6 +1557,7 @@ Partial Public Class Form1
                 Loop
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                If fs IsNot Nothing Then fs.Close()
             End Try
         End If
         Return result

@@ -214,7 +214,9 @@ Public Class Form3
                     ' Backspace removes a whole escaped group, e.g. "AB{+}" becomes "AB", and a
                     ' "^" pair, e.g. "A^C" becomes "A", so no half notation is left.
                     If Mid(tb1.Text, tb1.Text.Length, 1) = "}" Then
-                        For i = tb1.Text.Length To 1 Step -1
+                        ' The search starts before the character in the braces, which may be a
+                        ' brace itself, as in "{{}".
+                        For i = tb1.Text.Length - 2 To 1 Step -1
                             If Mid(tb1.Text, i, 1) = "{" Then
                                 tb1.Text = Mid(tb1.Text, 1, i - 1)
                                 Exit Select
@@ -316,7 +318,7 @@ done:
             Case 13
                 If tb1.Text.Length <> 0 Then
                     If Mid(tb1.Text, tb1.Text.Length, 1) = "}" Then
-                        For index = tb1.Text.Length To 1 Step -1
+                        For index = tb1.Text.Length - 2 To 1 Step -1
                             If Mid(tb1.Text, index, 1) = "{" Then
                                 tb1.Text = Mid(tb1.Text, 1, index - 1)
                                 GoTo jump
@@ -345,7 +347,7 @@ jump:
                 Exit Sub
 
             ' Shift toggles between the two layouts and leaves Alt and F-key mode. DrawTextUpper
-            ' and DrawTextLower also clear Ctrl mode.
+            ' and DrawTextLower also clear Ctrl mode, and Ctrl and Alt leave the shifted layout.
             Case 39, 50
                 AltButtonFlag = False
                 FKeyButtonFlag = False
@@ -615,6 +617,7 @@ jump:
         Dim i As Object
 
         AltButtonFlag = True
+        ShiftFlag = False
         ' ReDim to bi gives one entry for each Controls position from 0 to bi. The Draw routines
         ' read every entry, so the matching Form routine must run first.
         ReDim ControlString(bi)
@@ -732,6 +735,7 @@ jump:
         Dim i As Object
 
         ControlButtonFlag = True
+        ShiftFlag = False
         ReDim ControlString(bi)
         For i = 0 To bi
             ControlString(i) = " "
@@ -851,7 +855,7 @@ jump:
                 Dim fromPath As String = OriginalDBL
                 Dim toPath As String = Form1.DBLocation.Text
 
-                If Mid(fromPath.Length, 1) = "\" Then
+                If Mid(fromPath, fromPath.Length, 1) = "\" Then
                     fromPath = Mid(fromPath, 1, fromPath.Length - 1)
                 End If
                 ' The trailing backslash is stripped so that appending "\fpdata.txt" gives one

@@ -122,11 +122,14 @@ Module Module1
             Loop
         Catch ex As Exception
             MsgBox(ex.ToString)
+            sr.Close()
+            sx.Close()
+            Exit Sub
         End Try
 
         If Form1.MgrCheck.Checked = True Then
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "MgrOnly", "yes")
-            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "MgrOverride", Form1.Override.Text)
+            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "MgrOverride", StoredPhrase(Form1.Override.Text))
         Else
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "MgrOnly", "no")
         End If
@@ -194,14 +197,29 @@ Module Module1
 
 
     Public Sub Wait(ByVal seconds As Object)
-        Dim endTime As Double
-        Dim startTime As Double = DateAndTime.Timer
+        Dim endTime As Date
+        Dim startTime As Date = Now
 
-        endTime = startTime + seconds
-        Do While DateAndTime.Timer < endTime
+        endTime = startTime.AddSeconds(seconds)
+        Do While Now < endTime
             Application.DoEvents()
         Loop
     End Sub
+
+    ''' <summary>
+    ''' The override phrase as the registry keeps it: a salt, ":" and the salted SHA-256 hash, so the
+    ''' phrase itself is never stored. A phrase that is already the stored value is kept as it is.
+    ''' </summary>
+    Public Function StoredPhrase(ByVal phrase As String) As String
+        If phrase = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "MgrOverride", Nothing) Then Return phrase
+        Return PhraseHash(phrase, Guid.NewGuid().ToString("N"))
+    End Function
+
+    Public Function PhraseHash(ByVal phrase As String, ByVal salt As String) As String
+        Using sha As Security.Cryptography.SHA256 = Security.Cryptography.SHA256.Create()
+            Return salt & ":" & Convert.ToBase64String(sha.ComputeHash(Text.Encoding.UTF8.GetBytes(salt & phrase)))
+        End Using
+    End Function
 
     Public Function ConnectToServer() As Boolean
         ConnectToServer = False

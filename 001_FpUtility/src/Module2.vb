@@ -17,6 +17,7 @@ Module Module2
 
     Public Sub ManagerCheck()
         PostMsg("Manager, place your finger on the scanner" & vbCrLf & "or type in the pass phrase.", Color.Black, Color.Gainsboro)
+        managergood = False
         ReadAllUsers()
 
         Form_Main.OpenReader()
@@ -27,7 +28,7 @@ Module Module2
 
         Do
             Application.DoEvents()
-            If (Not String.IsNullOrEmpty(secret) AndAlso String.Equals(Form2.TextBox1.Text, secret, StringComparison.Ordinal)) Or managergood Then
+            If (Not String.IsNullOrEmpty(secret) AndAlso String.Equals(PhraseHash(Form2.TextBox1.Text, secret.Split(":"c)(0)), secret, StringComparison.Ordinal)) Or managergood Then
                 Form2.Dispose()
                 Exit Do
             ElseIf usernogood = False Then
@@ -77,14 +78,18 @@ Module Module2
     End Sub
 
     Private Sub ReadAllUsers()
-        Dim dbl As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "dbloc", Nothing)
+        Dim dbl As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\software\norvora\fp", "dbloc", "c:\fpdata")
         If Mid(dbl, dbl.Length, 1) <> "\" Then
             dbl = dbl & "\"
         End If
+        Username.Clear()
+        UserData.Clear()
+        UserFP.Clear()
         If System.IO.File.Exists(dbl & "fpdata.txt") Then
+            Dim fs As System.IO.FileStream = Nothing
             Try
                 Dim i As Integer
-                Dim fs As New System.IO.FileStream(dbl & "fpdata.txt", IO.FileMode.Open)
+                fs = New System.IO.FileStream(dbl & "fpdata.txt", IO.FileMode.Open)
                 Dim Line As String
                 Dim sr As New System.IO.StreamReader(fs)
                 Do
@@ -109,6 +114,7 @@ Module Module2
                 Loop
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                If fs IsNot Nothing Then fs.Close()
             End Try
         End If
     End Sub
@@ -124,11 +130,11 @@ Module Module2
     End Sub
 
     Public Sub Wait(ByVal seconds As Object)
-        Dim endTime As Double
-        Dim startTime As Double = DateAndTime.Timer
+        Dim endTime As Date
+        Dim startTime As Date = Now
 
-        endTime = startTime + seconds
-        Do While DateAndTime.Timer < endTime
+        endTime = startTime.AddSeconds(seconds)
+        Do While Now < endTime
             Application.DoEvents()
         Loop
     End Sub

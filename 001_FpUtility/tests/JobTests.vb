@@ -27,8 +27,22 @@ Public Class JobTests
             Scan(1)
             WaitFor(Function() sample.Image IsNot Nothing)
         Next
+        Assert.InRange(form._picSample_0.Image.Width * 392 / form._picSample_0.Image.Height, 350, 364)
         Scan(1)
         WaitFor(Function() form.ListBox1.Items.Contains("ALICE"))
+        ' Cancel after two scans: the reader stops taking fingers, and the next enrolment starts anew.
+        form.btnUserId.PerformClick()
+        TypeAndDone("ZED")
+        form.btnSimple.PerformClick()
+        TypeAndDone("0")
+        form.btnSaveUser.PerformClick()
+        Scan(3)
+        Scan(3)
+        form.btnCancel.PerformClick()
+        Dim late = {PutFinger(3), PutFinger(3)}
+        Threading.Thread.Sleep(1000)
+        Assert.All(late, Sub(f) Assert.True(File.Exists(f)))
+        Array.ForEach(late, AddressOf File.Delete)
         form.btnUserId.PerformClick()
         TypeAndDone("BOB")
         form.btnSimple.PerformClick()
@@ -65,15 +79,19 @@ Public Class JobTests
 
     <Fact>
     Public Sub U4_UpdatesASelectedUsersDataOnTheSameFinger()
-        WriteDb(SimpleRecord("ALICE", "1234", 1), SimpleRecord("BOB", "5678", 2))
+        Dim dan = TrackRecord("DAN", 4, "D1", "", "", "", "", "", "", "", "", "", "", "|", "^J")
+        WriteDb(SimpleRecord("ALICE", "1234", 1), SimpleRecord("BOB", "5678", 2), dan)
         Dim form = Start()
+        form.ListBox1.SelectedItem = "ALICE"
+        form.ListBox1.SelectedItem = "DAN"
+        Assert.Equal({"|", "^J"}, {App.Forms.MsrAdvance.TrackSeparator.Text, App.Forms.MsrAdvance.EndofDataTerminator.Text})
         form.ListBox1.SelectedItem = "ALICE"
         Assert.Equal("1234", form.SimpleData.Text)
         form.btnSimple.PerformClick()
         TypeAndDone("999")
         Assert.Equal("Update User", form.btnSaveUser.Text)
         form.btnSaveUser.PerformClick()
-        Assert.Equal(SimpleRecord("ALICE", "999", 1).Concat(SimpleRecord("BOB", "5678", 2)), File.ReadAllLines(DbFile()))
+        Assert.Equal(SimpleRecord("ALICE", "999", 1).Concat(SimpleRecord("BOB", "5678", 2)).Concat(dan), File.ReadAllLines(DbFile()))
     End Sub
 
     <Fact>
@@ -149,6 +167,9 @@ Public Class JobTests
         Assert.Equal("Qq{!}", kb.tb1.Text)
         Press(53, 14)
         Assert.Equal("Qq{!}!Q", kb.tb1.Text)
+        Press(39, 53, 14)
+        Assert.Equal("Qq{!}!Q!Q", kb.tb1.Text)
+        Press(13)
         Press(54)
         Assert.Equal("F5", KeyButton(5).Text)
         Press(5)
@@ -196,7 +217,7 @@ Public Class JobTests
         WaitFor(Function() form.ListBox1.Items.Contains("MANAGER"))
         Assert.Equal(SimpleRecord("MANAGER", " ", 5), File.ReadAllLines(DbFile()))
         Assert.Equal("yes", Registry.GetValue(Key, "MgrOnly", Nothing))
-        Assert.Equal("OPEN", Registry.GetValue(Key, "MgrOverride", Nothing))
+        Assert.DoesNotContain("OPEN", CStr(Registry.GetValue(Key, "MgrOverride", Nothing)))
 
         ' The next start: a wrong finger flashes red, then the phrase lets the user in.
         CloseForms()
@@ -232,6 +253,20 @@ Public Class JobTests
         form = Start()
         u.Dispose()
         Assert.True(form.Visible)
+
+        ' And once more in the same run: the prompt waits again, and the manager's finger is still its one match.
+        CloseForms()
+        Dim ticks As Integer = 0
+        Dim v As New Timer With {.Interval = 500}
+        AddHandler v.Tick, Sub()
+                               ticks += 1
+                               If ticks = 1 Then PutFinger(7)
+                               If ticks = 10 Then App.Forms.Form2.TextBox1.Text = "OPEN"
+                           End Sub
+        v.Start()
+        Start()
+        v.Dispose()
+        Assert.InRange(ticks, 1, 9)
     End Sub
 
     <Fact>

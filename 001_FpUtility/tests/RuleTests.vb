@@ -27,6 +27,19 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub AnUpdateThatFailsOnABrokenRecordLeavesTheDatabaseAsItWas()
+        Dim lines = SimpleRecord("ALICE", "1234", 1).Concat(SimpleRecord("BOB", "5678", 2)).Concat({"CARL"}).ToArray()
+        File.WriteAllLines(DbFile(), lines)
+        Dim form As Global.FpUtility.Form1 = Nothing
+        Answer("OK", Sub() form = Start())
+        Answer("OK", Sub() form.ListBox1.SelectedItem = "ALICE")
+        form.btnSimple.PerformClick()
+        TypeAndDone("999")
+        Answer("OK", AddressOf form.btnSaveUser.PerformClick)
+        Assert.Equal(lines, File.ReadAllLines(DbFile()))
+    End Sub
+
+    <Fact>
     Public Sub DuplicateTrackDataNeedsAllThirteenFieldsEqual()
         WriteDb(SimpleRecord("ALICE", "B1", 1), Bob)
         Dim form = Start()

@@ -62,7 +62,8 @@ namespace FPIdentify
             {
 
                 _readers = ReaderCollection.GetReaders();
-                MyProject.Forms.Form_Main.CurrentReader = _readers[0];
+                // With no reader there is none to take, and OpenReader's failure below retries.
+                MyProject.Forms.Form_Main.CurrentReader = _readers.Count > 0 ? _readers[0] : null;
 
                 cr = MyProject.Forms.Form_Main.CurrentReader;
 
@@ -111,7 +112,7 @@ namespace FPIdentify
         {
             string t = "";
             int i = 0;
-            FileStream fs;
+            FileStream fs = null;
 
             List<string> records = new List<string>();
 
@@ -224,6 +225,8 @@ namespace FPIdentify
                 {
                     ProjectData.SetProjectError(ex);
                     Interaction.MsgBox(ex.ToString(), MsgBoxStyle.OkOnly, null);
+                    if (fs != null)
+                        fs.Close();
                     ProjectData.ClearProjectError();
                 }
             }

@@ -23,6 +23,11 @@ namespace DPUruNet
             return collection;
         }
 
+        public int Count
+        {
+            get { return readers.Count; }
+        }
+
         // Past the end there is no reader: the caller meets the failure when it uses it.
         public Reader this[int index]
         {
