@@ -19,8 +19,8 @@ namespace FPIdentify
     internal sealed class Module1
     {
 
-        public static string st;
-        public static string kk;
+        public static string sendText;
+        public static string autoItArgs;
         public const int DPFJ_PROBABILITY_ONE = 2147483647;
         public static bool waitflag = false;
 
@@ -40,7 +40,6 @@ namespace FPIdentify
         private static Reader cr = null;
 
         [System.STAThread()]
-        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining | System.Runtime.CompilerServices.MethodImplOptions.NoOptimization)]
         public static void Main()
         {
             CheckForExistingInstance();
@@ -73,31 +72,23 @@ namespace FPIdentify
 
                     MyProject.Forms.Form_Main.StartCaptureAsync(OnCaptured);
                 }
-                catch (System.NullReferenceException ex)
+                catch (System.NullReferenceException)
                 {
-                    ProjectData.SetProjectError(ex);
-
                     stop_time = DateAndTime.Now;
                     elapsed_time = stop_time.Subtract(start_time);
 
                     if (elapsed_time.TotalSeconds < 30)
                     {
-                        ProjectData.ClearProjectError();
                         continue;
                     }
                     else
                         Interaction.MsgBox("Finger print reader not detected.", MsgBoxStyle.Critical, null);
 
                     ProjectData.EndApp();
-
-                    ProjectData.ClearProjectError();
-
                 }
                 catch (System.Exception ex)
                 {
-                    ProjectData.SetProjectError(ex);
                     Interaction.MsgBox(ex.ToString(), MsgBoxStyle.OkOnly, null);
-                    ProjectData.ClearProjectError();
                 }
                 break;
             }
@@ -223,11 +214,9 @@ namespace FPIdentify
 
                 catch (System.Exception ex)
                 {
-                    ProjectData.SetProjectError(ex);
                     Interaction.MsgBox(ex.ToString(), MsgBoxStyle.OkOnly, null);
                     if (fs != null)
                         fs.Close();
-                    ProjectData.ClearProjectError();
                 }
             }
         }
@@ -267,20 +256,20 @@ namespace FPIdentify
                     // so the same index selects UserData.
                     int val = result.Indexes[0][0];
 
-                    st = UserData[val];
+                    sendText = UserData[val];
 
                     // AutoIt reads the argument as one double-quoted line holding a single-quoted
                     // string. Single quotes are doubled, and double quotes become ' & Chr(34) & '
                     // so they cannot close the outer quotes. Flag 0 makes send treat characters
                     // such as + ^ ! # and braces as key codes.
-                    kk = " /AutoIt3ExecuteLine " + "\"" + "send ('" + st.Replace("'", "''").Replace("\"", "' & Chr(34) & '") + "' ,0)" + "\"";
+                    autoItArgs = " /AutoIt3ExecuteLine " + "\"" + "send ('" + sendText.Replace("'", "''").Replace("\"", "' & Chr(34) & '") + "' ,0)" + "\"";
 
                     // The x86 Program Files folder exists only on 64-bit Windows, so its presence
                     // picks the 64-bit AutoIt executable.
                     if (Directory.Exists("c:\\program files (x86)"))
-                        Process.Start("autoit3_x64.exe", kk);
+                        Process.Start("autoit3_x64.exe", autoItArgs);
                     else
-                        Process.Start("autoit3.exe", kk);
+                        Process.Start("autoit3.exe", autoItArgs);
                 }
                 else
                 {
@@ -302,16 +291,14 @@ namespace FPIdentify
             MyProject.Forms.Form1.Label1.Text = Conversions.ToString(Message);
 
             MyProject.Forms.Form1.Label1.BackColor = (Color)(bColor == null ? new Color() : bColor);
-            
-            // 100 / 1.0 is 100.0. Opacity is limited to 0–1, so the form ends up fully opaque.
-            MyProject.Forms.Form1.Opacity = 100 / 1.0;
+
+            MyProject.Forms.Form1.Opacity = 1.0;
             MyProject.Forms.Form1.Show();
             MyProject.Forms.Form1.BringToFront();
             // Lets the label repaint now, because the caller may block right after.
             Application.DoEvents();
         }
 
-        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining | System.Runtime.CompilerServices.MethodImplOptions.NoOptimization)]
         public static void CheckForExistingInstance()
         {
             // A second process with this name means an instance is already running, so this one
