@@ -1000,7 +1000,7 @@ Partial Public Class Form1
             If resultConversion.ResultCode <> Constants.ResultCode.DP_SUCCESS Then
                 count -= 1
 
-                Throw New Exception("" & resultConversion.ResultCode.ToString)
+                Throw New Exception(resultConversion.ResultCode.ToString)
             End If
 
 
@@ -1087,7 +1087,7 @@ Partial Public Class Form1
     Private Delegate Sub SendMessageCallback0(ByVal action0 As Action0, ByVal payload0 As Object)
     Private Delegate Sub SendMessageCallback1(ByVal action1 As Action1, ByVal payload1 As Object)
     Private Delegate Sub SendMessageCallback2(ByVal action2 As Action2, ByVal payload2 As Object)
-    Private Delegate Sub SendMessageCallback3(ByVal action1 As Action3, ByVal payload3 As Object)
+    Private Delegate Sub SendMessageCallback3(ByVal action3 As Action3, ByVal payload3 As Object)
 
     Public Enum Action0
         SendBitmap0
@@ -1299,8 +1299,8 @@ Partial Public Class Form1
         ' Check if invoke is required by the object, and will return true on any
         ' UI thread calls outside the Forms thread
         If Track1.InvokeRequired Then
-            Dim SSTr2 As New EDTrack1(AddressOf EDtr1)
-            Track1.Invoke(SSTr2, New Object() {b})
+            Dim SSTr1 As New EDTrack1(AddressOf EDtr1)
+            Track1.Invoke(SSTr1, New Object() {b})
         Else
             Track1.Enabled = b
         End If
@@ -1310,8 +1310,8 @@ Partial Public Class Form1
         ' Check if invoke is required by the object, and will return true on any
         ' UI thread calls outside the Forms thread
         If Track2.InvokeRequired Then
-            Dim SSTr3 As New EDTrack2(AddressOf EDtr2)
-            Track2.Invoke(SSTr3, New Object() {b})
+            Dim SSTr2 As New EDTrack2(AddressOf EDtr2)
+            Track2.Invoke(SSTr2, New Object() {b})
         Else
             Track2.Enabled = b
         End If
@@ -1380,14 +1380,12 @@ Partial Public Class Form1
     Private Sub ScaleImage(ByVal p As PictureBox, ByRef i As Bitmap)
         'Fit the height
         If i.Height > p.Height Then
-            Dim thumb1 As New Bitmap(i, New Size(i.Width * p.Height \ i.Height, p.Height))
-            i = thumb1
+            i = New Bitmap(i, New Size(i.Width * p.Height \ i.Height, p.Height))
         End If
 
         'Fit the width
         If i.Width > p.Width Then
-            Dim thumb2 As New Bitmap(i, New Size(p.Width, i.Height * p.Width \ i.Width))
-            i = thumb2
+            i = New Bitmap(i, New Size(p.Width, i.Height * p.Width \ i.Width))
         End If
 
     End Sub

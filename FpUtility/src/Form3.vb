@@ -136,13 +136,13 @@ Public Class Form3
 
     Sub AddButtonS(ByVal row, ByVal x, ByVal width)
         Dim buttonfont As New Font("arial", 14, FontStyle.Regular)
-        Dim heightt As Byte = 55
+        Dim height As Byte = 55
         Dim btn As Button
         btn = New Button
         btn.Parent = Me
         btn.TabStop = False
 
-        btn.Bounds = New Rectangle(x - offsetx, offsety + ((row - 1) * heightt), width, 55)
+        btn.Bounds = New Rectangle(x - offsetx, offsety + ((row - 1) * height), width, height)
         btn.Font = buttonfont
         m_items.Add(btn)
         Me.Controls.Add(btn)

@@ -21,7 +21,7 @@ Module Module1
         Form3.Lb1.Text = heading
         Form3.tb1.Text = ShowData
         Form3.tb1.SelectionStart = 0
-        Form3.tb1.SelectionLength = 99
+        Form3.tb1.SelectionLength = Form3.EndofText
         If MSRAdvancef = True Then
             MSRadvanceFlag = True
             MsrAdvance.Hide()

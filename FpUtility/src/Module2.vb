@@ -61,12 +61,12 @@ Module Module2
             If result.ResultCode <> Constants.ResultCode.DP_SUCCESS Then
                 Exit Sub
             End If
-            Dim tb As Integer = result.Indexes.Length
-            Dim bb As Integer
+            Dim matches As Integer = result.Indexes.Length
+            Dim match As Integer
 
-            If tb = 1 Then
-                bb = result.Indexes(0)(0)
-                If LCase(Username(bb)) = "manager" Then
+            If matches = 1 Then
+                match = result.Indexes(0)(0)
+                If LCase(Username(match)) = "manager" Then
                     If Form_Main.CurrentReader Is Nothing Then Form_Main.CurrentReader = cr
                     Form_Main.CancelCaptureAndCloseReader(AddressOf OnCapturedManager)
                     managergood = True
