@@ -4,11 +4,11 @@ using Xunit;
 
 namespace FPIdentify.Tests
 {
-    /// <summary>One test a job of FPIdentify, I1 to I5, and the jobs that join the two programs, U12 and U13.</summary>
+    /// <summary>One test a job of FPIdentify, and of the jobs that join the two programs.</summary>
     public class JobTests : ProgramTest
     {
         [Fact]
-        public void I1_StartsOnceClosesFpUtilityAndWaitsForAFinger()
+        public void StartsOnceClosesFpUtilityAndWaitsForAFinger()
         {
             WriteDb(SimpleRecord("ALICE", "hello", 1));
             Process utility = Launch("FpUtility");
@@ -24,7 +24,7 @@ namespace FPIdentify.Tests
         }
 
         [Fact]
-        public void I2_TypesTheDataOfTheOneUserWhoseFingerMatches()
+        public void TypesTheDataOfTheOneUserWhoseFingerMatches()
         {
             WriteDb(SimpleRecord("ALICE", "hello", 1), TrackRecord("BOB", 2, "B1", "22", "", "", "", "", "", "", "", "", "", "", "^M"));
             StartIdentify(2);
@@ -35,7 +35,7 @@ namespace FPIdentify.Tests
         }
 
         [Fact]
-        public void I3_NoMatchOrTwoCandidatesTypeNothing()
+        public void NoMatchOrTwoCandidatesTypeNothing()
         {
             WriteDb(SimpleRecord("ALICE", "hello", 1), SimpleRecord("CARL", "c", 3), SimpleRecord("DAVE", "d", 3));
             StartIdentify(4);
@@ -50,7 +50,7 @@ namespace FPIdentify.Tests
         }
 
         [Fact]
-        public void I4_WithoutAReaderTellsAfter30SecondsAndEnds()
+        public void WithoutAReaderTellsAfter30SecondsAndEnds()
         {
             Process identify = Launch("FPIdentify", ReaderDir + "-absent");
             Thread.Sleep(25000);
@@ -63,7 +63,7 @@ namespace FPIdentify.Tests
         }
 
         [Fact]
-        public void U13_I5_FpUtilitysStartMakesFPIdentifyLetGoAndEnd()
+        public void FpUtilitysStartMakesFPIdentifyLetGoAndEnd()
         {
             WriteDb(SimpleRecord("ALICE", "hello", 1));
             Process identify = StartIdentify(1);
@@ -73,7 +73,7 @@ namespace FPIdentify.Tests
         }
 
         [Fact]
-        public void U12_ExitStoresTheDatabaseLocationAndTheCounter()
+        public void ExitStoresTheDatabaseLocationAndTheCounter()
         {
             Process utility = Launch("FpUtility");
             WaitFor(() => Windows("Finger Print Utility  v1.8").Length == 1);

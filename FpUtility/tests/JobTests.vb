@@ -1,12 +1,12 @@
 Imports Microsoft.Win32
 Imports App = FpUtility.My.MyProject
 
-''' <summary>One test a job of FpUtility, U1 to U11, run through its forms as a user runs them.</summary>
+''' <summary>One test a job of FpUtility, run through its forms as a user runs them.</summary>
 Public Class JobTests
     Inherits AppTest
 
     <Fact>
-    Public Sub U1_StartListsTheUsersOfTheDatabaseFolder()
+    Public Sub StartListsTheUsersOfTheDatabaseFolder()
         WriteDb(SimpleRecord("ALICE", "1234", 1), TrackRecord("BOB", 2, "B1", "2", "", "", "", "", "", "", "", "", "", "", "^M"), SimpleRecord("CARL", "9", 3))
         Dim form = Start()
         Assert.Equal({"ALICE", "BOB", "CARL"}, form.ListBox1.Items.Cast(Of String)())
@@ -14,7 +14,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub U2_EnrolsSimpleUsersWithFourScansEach()
+    Public Sub EnrolsSimpleUsersWithFourScansEach()
         Dim form = Start()
         form.RadioButton1.Checked = True
         form.btnUserId.PerformClick()
@@ -56,7 +56,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub U3_EnrolsATrackUserWithTheAutoIncrementCounter()
+    Public Sub EnrolsATrackUserWithTheAutoIncrementCounter()
         Dim form = Start()
         form.RadioButton3.Checked = True
         form.CheckBox1.Checked = True
@@ -78,7 +78,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub U4_UpdatesASelectedUsersDataOnTheSameFinger()
+    Public Sub UpdatesASelectedUsersDataOnTheSameFinger()
         Dim dan = TrackRecord("DAN", 4, "D1", "", "", "", "", "", "", "", "", "", "", "|", "^J")
         WriteDb(SimpleRecord("ALICE", "1234", 1), SimpleRecord("BOB", "5678", 2), dan)
         Dim form = Start()
@@ -95,7 +95,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub U5_DeletesAUserOnOkOnly()
+    Public Sub DeletesAUserOnOkOnly()
         WriteDb(SimpleRecord("ALICE", "1234", 1), SimpleRecord("BOB", "5678", 2))
         Dim form = Start()
         form.ListBox1.SelectedItem = "ALICE"
@@ -110,7 +110,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub U6_WarnsOfDuplicateDataAndRefusesAUserIdThatExists()
+    Public Sub WarnsOfDuplicateDataAndRefusesAUserIdThatExists()
         WriteDb(SimpleRecord("ALICE", "1234", 1))
         Dim form = Start()
         form.RadioButton1.Checked = True
@@ -132,7 +132,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub U7_MsrAdvancedDataEditsEachFieldClearsAndCloses()
+    Public Sub MsrAdvancedDataEditsEachFieldClearsAndCloses()
         Dim form = Start()
         form.Button1.PerformClick()
         Dim msr = App.Forms.MsrAdvance
@@ -157,7 +157,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub U8_OnScreenKeyboardLayoutsBackspaceDoneAndEsc()
+    Public Sub OnScreenKeyboardLayoutsBackspaceDoneAndEsc()
         Dim form = Start()
         form.RadioButton1.Checked = True
         form.btnSimple.PerformClick()
@@ -201,7 +201,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub U9_ManagerOnlyAccessNeedsTheManagersFingerOrThePhrase()
+    Public Sub ManagerOnlyAccessNeedsTheManagersFingerOrThePhrase()
         Dim form = Start()
         form.RadioButton1.Checked = True
         form.btnUserId.PerformClick()
@@ -270,7 +270,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub U10_ADatabaseLocationPickedIsListedAndUsed()
+    Public Sub ADatabaseLocationPickedIsListedAndUsed()
         WriteDb(SimpleRecord("ALICE", "1234", 1))
         Dim other As String = NewFolder()
         File.WriteAllLines(DbFile(other), SimpleRecord("BOB", "5678", 2))
@@ -292,7 +292,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub U11_AboutBoxShowsTheAssemblyInfo()
+    Public Sub AboutBoxShowsTheAssemblyInfo()
         Dim form = Start()
         form.AboutToolStripMenuItem.PerformClick()
         Dim about = App.Forms.AboutBox1
